@@ -92,8 +92,8 @@ Public Class Small_Overlay
     End Sub
 
     Sub getvalues()                      ' Gets the warning thresholds from the registry
-        Dim serverdefault As String = "HKEY_local_machine\software\SelmeTia\HDXmonitor"
-        Dim userdefault As String = "HKEY_current_user\software\SelmeTia\HDXmonitor"
+        Dim serverdefault As String = "HKEY_LOCAL_MACHINE\software\SelmeTia\HDXmonitor"
+        Dim userdefault As String = "HKEY_CURRENT_USER\software\SelmeTia\HDXmonitor"
         Dim minvalue, maxvalue As Integer
 
         ' A missing registry value comes back as Nothing and reads as 0. Anything below 1 falls
