@@ -10,6 +10,7 @@ Public Class Small_Overlay
     Dim allowclose As Boolean = True
     Dim promptbeforeclose As Boolean = True
     Dim showwindow As Boolean = False
+    Dim dragstart As Integer          '* where the drag on the icon began
     Private Sub dockform()
         Me.Hide()
         Me.Opacity = 0.75
@@ -184,9 +185,9 @@ Public Class Small_Overlay
 
             '### Sorting through instances for the username
             For Each strInstance In arrInstances
-                ' The first instance whose name contains the user name wins, and any later matches
-                ' are ignored.
-                If strInstance.Contains(user) Then             '* the sesh channel instance contains the username
+                ' The first instance whose name holds the user name in brackets wins, and any later
+                ' matches are ignored.
+                If strInstance.Contains("(" & user & ")") Then '* the sesh channel instance contains the username
                     result = strInstance
                     Exit For                                   '* once found exit the loop
                 End If
@@ -275,9 +276,13 @@ Public Class Small_Overlay
 
     Private Sub PictureBox2_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseUp
         If Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
-            ' While docked, a drag on the icon only slides the form sideways by the mouse offset
+            ' While docked, a drag on the icon only slides the form sideways by the drag distance
             ' and keeps it on the top edge.
-            Me.Location = New Point(Me.Location.X + e.X, 0)
+            Me.Location = New Point(Me.Location.X + e.X - dragstart, 0)
         End If
+    End Sub
+
+    Private Sub PictureBox2_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseDown
+        dragstart = e.X
     End Sub
 End Class

@@ -57,6 +57,9 @@ Public Class OverlayTests
     Public Sub StartFindsTheUsersOwnSession()
         Start()
         Assert.Equal("ICA-tcp#1 (bob)", overlay.GroupBox1.Text)
+        ' Another user whose name holds bob's, listed first, is not taken for bob.
+        Publish({"ICA-tcp#0 (bobby)", 1024, 1024, 5}, {"ICA-tcp#1 (bob)", 15728640, 409600, 42})
+        Assert.Equal("ICA-tcp#1 (bob)", overlay.getusercounter())
     End Sub
 
     <Fact>
