@@ -236,7 +236,7 @@ Public Class Small_Overlay
         Return result
     End Function
 
-    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
+    Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
         If Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
             undock()
         Else
