@@ -65,7 +65,7 @@ Partial Class Small_Overlay
         '
         'PictureBox2
         '
-        Me.PictureBox2.BackgroundImage = Global.HDXWatcher.My.Resources.Resources.jkl2
+        Me.PictureBox2.BackgroundImage = Global.HDXWatcher.My.Resources.Resources.DockIcon
         Me.PictureBox2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.PictureBox2.Location = New System.Drawing.Point(249, 4)
         Me.PictureBox2.Name = "PictureBox2"

@@ -12,9 +12,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property jkl2() As System.Drawing.Bitmap
+        Friend ReadOnly Property DockIcon() As System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("jkl2"), System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("DockIcon"), System.Drawing.Bitmap)
             End Get
         End Property
     End Module
