@@ -115,12 +115,12 @@ Public Class Small_Overlay
             End If
         End If
 
-        redWarning = Convert.ToInt32(maxvalue.ToString)
-        yellowWarning = Convert.ToInt32(minvalue.ToString)
+        RedWarning = maxvalue
+        YellowWarning = minvalue
         ' The colouring in processfigures assumes yellow is not above red, so the program exits
         ' rather than run with inverted thresholds.
-        If yellowwarning > redwarning Then
-            MsgBox("The yellow warning metric (" & yellowwarning & ") is greater than the red warning (" & redwarning & "), this will lead to unwanted results, Closing")
+        If YellowWarning > RedWarning Then
+            MsgBox("The yellow warning metric (" & YellowWarning & ") is greater than the red warning (" & RedWarning & "), this will lead to unwanted results, Closing")
             End
         End If
     End Sub
@@ -163,7 +163,7 @@ Public Class Small_Overlay
     Public Function getusercounter()
         Dim user As String = Environ("username")
         Dim result As String = ""
-        Dim sessionname As String = Environ("sessionname").ToString.ToLower
+        Dim sessionname As String = Environ("sessionname").ToLower
         Select Case sessionname                '* determines the type of session
             Case "console"
             Case "ica*"
@@ -231,7 +231,7 @@ Public Class Small_Overlay
         If inputInt < 0 Then
             result = 0
         Else
-            result = inputint
+            result = inputInt
         End If
         Return result
     End Function
