@@ -170,18 +170,18 @@ Public Class Small_Overlay
             Case "RDP*"
         End Select
 
-        Dim strCategory As System.Diagnostics.PerformanceCounterCategory
+        Dim category As System.Diagnostics.PerformanceCounterCategory
         Dim arrInstances() As String
         Dim strInstance As String
 
         '### Connecting to the category Ica Session
         Try
-            strCategory = _
+            category = _
                 New System.Diagnostics.PerformanceCounterCategory("Ica Session")
 
 
             '### Gtting the instance from the category
-            arrInstances = strCategory.GetInstanceNames() '  From the instance get the process info
+            arrInstances = category.GetInstanceNames() '  From the instance get the process info
 
             '### Sorting through instances for the username
             For Each strInstance In arrInstances
